@@ -138,8 +138,19 @@ Public Class formMain
     End If
   End Sub
 
+  ''' <summary>
+  ''' FromGUI hands the registration names and key to the licenser; then the licence state is shown.
+  ''' </summary>
   Private Sub LicenseToGUI(ByVal FromGUI As Boolean)
-
+    If FromGUI Then
+      AM.gLicenser.Register(EditBoxName1.Text, EditBoxName2.Text, EditBoxName3.Text, EditBoxRegKey.Text)
+    End If
+    If AM.gLicenser.Licensed Then
+      LabelRegistered.Text = IIf(AM.GetGUILanguage = enumActVersion.German, "Diese Kopie ist registriert.", "This copy is registered.")
+    Else
+      LabelRegistered.Text = IIf(AM.GetGUILanguage = enumActVersion.German, "Diese Kopie ist nicht registriert.", "This copy is not registered.")
+      If Not Text.EndsWith(AppStr.GUI.Demo) Then Text &= AppStr.GUI.Demo
+    End If
   End Sub
 #End Region
 
@@ -203,7 +214,7 @@ Public Class formMain
       If AM.GetGUILanguage = enumActVersion.German Then
         MsgBox("Bei der Ausführung ist ein Fehler aufgetreten. (" & ex.Message & ")")
       Else
-        MsgBox("An error occurred. (" & ex.Message & ")")
+        Console.Error.WriteLine(ex.ToString) : MsgBox("An error occurred. (" & ex.Message & ")")
       End If
     End Try
   End Sub

@@ -1,0 +1,60 @@
+''' <summary>
+''' Runs the plug-in as its host does, and acts in its modal dialogs while they are open.
+''' </summary>
+Module Helpers
+
+    ''' <summary>
+    ''' The texts of the message boxes that were closed by WhileOpen.
+    ''' </summary>
+    Public Messages As New List(Of String)
+
+    Public Function LoadPlugin(ByRef App As Act.UI.ActApplication) As clsPlugin
+        App = New Act.UI.ActApplication
+        Dim Plugin As New clsPlugin
+        Plugin.OnLoad(App)
+        App.OnCurrentViewChanged()
+        Return Plugin
+    End Function
+
+    Public Function PluginButton(ByVal App As Act.UI.ActApplication) As ToolStripItem
+        Return App.ToolBars(Act.UI.ActApplication.ContactDetailToolBar).Items("Addressmaster")
+    End Function
+
+    ''' <summary>
+    ''' Starts Action, which opens a modal formMain; OnDialog is run in it, then it is closed. A
+    ''' message box that opens meanwhile is closed and its text kept in Messages.
+    ''' </summary>
+    Public Sub WhileOpen(ByVal Action As Action, ByVal OnDialog As Action(Of formMain))
+        Dim Done As Boolean = False
+        Dim Failure As Exception = Nothing
+        Dim Tick As New Timer With {.Interval = 200}
+        AddHandler Tick.Tick, Sub()
+                                  For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                      If Not TypeOf f Is formMain AndAlso f.Modal Then
+                                          Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                          Messages.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+                                          f.Close()
+                                          Exit Sub
+                                      End If
+                                  Next
+                                  Dim Dialog As formMain = Application.OpenForms.OfType(Of formMain).FirstOrDefault()
+                                  If Dialog Is Nothing OrElse Not Dialog.Visible OrElse Done Then Exit Sub
+                                  Done = True
+                                  Try
+                                      OnDialog(Dialog)
+                                  Catch ex As Exception
+                                      Failure = ex
+                                  End Try
+                                  Dialog.Close()
+                              End Sub
+        Tick.Start()
+        Try
+            Action()
+        Finally
+            Tick.Dispose()
+        End Try
+        If Failure IsNot Nothing Then Throw New Exception("In the dialog: " & Failure.Message, Failure)
+        Assert.True(Done, "The dialog did not open.")
+    End Sub
+
+End Module

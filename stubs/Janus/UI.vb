@@ -1,0 +1,117 @@
+' Replacement of the commercial Windows Forms control suite's tab control (Janus.Windows.UI.Tab)
+' and its shared enums, built on System.Windows.Forms.TabControl.
+Namespace Janus.Windows.UI
+
+    Public Enum VisualStyle
+        Standard
+        Office2003
+        Office2007
+    End Enum
+
+    Public Enum TriState
+        [Default]
+        [False]
+        [True]
+    End Enum
+
+End Namespace
+
+Namespace Janus.Windows.UI.Dock
+
+    Public Enum PanelVisualStyle
+        Standard
+        Office2003
+        Office2007
+    End Enum
+
+End Namespace
+
+Namespace Janus.Windows.UI.Tab
+
+    Public Enum TabVisualStyle
+        Standard
+        Office2003
+        Office2007
+    End Enum
+
+    Public Class TabEventArgs
+        Inherits EventArgs
+        Public ReadOnly Page As UITabPage
+        Public Sub New(ByVal page As UITabPage)
+            Me.Page = page
+        End Sub
+    End Class
+
+    Public Class TabFormatStyle
+        Public Property FontBold As TriState
+    End Class
+
+    Public Class TabStateStyles
+        Public ReadOnly Property SelectedFormatStyle As New TabFormatStyle
+    End Class
+
+    Public Class UITab
+        Inherits TabControl
+        Implements ISupportInitialize
+
+        Public Property FirstTabOffset As Integer
+        Public Property VisualStyle As TabVisualStyle
+        Public Property VisualStyleManager As Janus.Windows.Common.VisualStyleManager
+        Public ReadOnly Property TabsStateStyles As New TabStateStyles
+
+        Public Event SelectedTabChanged(ByVal sender As Object, ByVal e As TabEventArgs)
+
+        Public Shadows Property SelectedTab As UITabPage
+            Get
+                Return TryCast(MyBase.SelectedTab, UITabPage)
+            End Get
+            Set(ByVal value As UITabPage)
+                MyBase.SelectedTab = value
+            End Set
+        End Property
+
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            RaiseEvent SelectedTabChanged(Me, New TabEventArgs(SelectedTab))
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    Public Class UITabPage
+        Inherits TabPage
+
+        Private _Owner As TabControl
+        Private _TabVisible As Boolean = True
+
+        Public Property AllowClose As Boolean = True
+
+        ''' <summary>
+        ''' The base tab page shows no icon beside its text; the value is held.
+        ''' </summary>
+        Public Property Icon As Icon
+
+        ''' <summary>
+        ''' False takes the page out of its tab control; True puts it back at the end.
+        ''' </summary>
+        Public Property TabVisible As Boolean
+            Get
+                Return _TabVisible
+            End Get
+            Set(ByVal value As Boolean)
+                _TabVisible = value
+                If Not value AndAlso TypeOf Parent Is TabControl Then
+                    _Owner = CType(Parent, TabControl)
+                    _Owner.TabPages.Remove(Me)
+                ElseIf value AndAlso _Owner IsNot Nothing AndAlso Not _Owner.TabPages.Contains(Me) Then
+                    _Owner.TabPages.Add(Me)
+                End If
+            End Set
+        End Property
+    End Class
+
+End Namespace
