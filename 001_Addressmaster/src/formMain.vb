@@ -214,7 +214,7 @@ Public Class formMain
       If AM.GetGUILanguage = enumActVersion.German Then
         MsgBox("Bei der Ausführung ist ein Fehler aufgetreten. (" & ex.Message & ")")
       Else
-        Console.Error.WriteLine(ex.ToString) : MsgBox("An error occurred. (" & ex.Message & ")")
+        MsgBox("An error occurred. (" & ex.Message & ")")
       End If
     End Try
   End Sub

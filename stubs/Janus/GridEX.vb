@@ -149,15 +149,20 @@ Namespace Janus.Windows.GridEX
     End Class
 
     ''' <summary>
-    ''' A grid bound to one table of a DataSet. A column with a value list shows the text of the
-    ''' item whose value is in the cell and, with EditType DropDownList, is edited by choosing an
-    ''' item from a drop-down list that stores the item's value.
+    ''' A grid that shows one table of a DataSet (DataSource and DataMember) and writes the user's
+    ''' edits back to it; it follows the table's changes. A column with a value list shows the text
+    ''' of the item whose value is in the cell and, with EditType DropDownList, is edited by choosing
+    ''' an item from a drop-down list that stores the item's value.
     ''' </summary>
     Public Class GridEX
         Inherits DataGridView
 
-        Private WithEvents DropDown As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Visible = False, .DisplayMember = "Text"}
+        Private WithEvents DropDown As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Visible = False}
         Private DropDownCell As DataGridViewCell
+        Private WithEvents Table As DataTable
+        Private _DataSource As Object
+        Private _DataMember As String = String.Empty
+        Private Syncing As Boolean
 
         Public Property GroupByBoxVisible As Boolean = True
         Public Property GroupRowVisualStyle As GroupRowVisualStyle
@@ -167,7 +172,6 @@ Namespace Janus.Windows.GridEX
         Public ReadOnly Property Tables As New List(Of GridEXTable)
 
         Public Sub New()
-            AutoGenerateColumns = False
             AllowUserToAddRows = False
             AllowUserToDeleteRows = False
             Controls.Add(DropDown)
@@ -191,27 +195,55 @@ Namespace Janus.Windows.GridEX
             End Set
         End Property
 
-        Private ReadOnly Property BoundTable As DataTable
+        Public Shadows Property DataSource As Object
             Get
-                Dim ds As DataSet = TryCast(DataSource, DataSet)
-                If ds Is Nothing OrElse Not ds.Tables.Contains(DataMember) Then Return Nothing
-                Return ds.Tables(DataMember)
+                Return _DataSource
             End Get
+            Set(ByVal value As Object)
+                _DataSource = value
+                Bind()
+            End Set
         End Property
+
+        Public Shadows Property DataMember As String
+            Get
+                Return _DataMember
+            End Get
+            Set(ByVal value As String)
+                _DataMember = value
+                Bind()
+            End Set
+        End Property
+
+        Private Sub Bind()
+            Dim ds As DataSet = TryCast(_DataSource, DataSet)
+            If ds Is Nothing Then
+                Table = Nothing
+            ElseIf ds.Tables.Contains(_DataMember) Then
+                Table = ds.Tables(_DataMember)
+            ElseIf ds.Tables.Count > 0 Then
+                Table = ds.Tables(0)
+            End If
+            Refetch()
+        End Sub
 
         ''' <summary>
         ''' Builds Tables(0) with one column for each column of the bound table.
         ''' </summary>
         Public Sub RetrieveStructure()
+            Syncing = True
+            Rows.Clear()
             Columns.Clear()
             Tables.Clear()
-            Dim table As New GridEXTable
-            For Each dc As DataColumn In BoundTable.Columns
-                Dim col As New DataGridViewTextBoxColumn With {.DataPropertyName = dc.ColumnName, .HeaderText = dc.Caption, .Name = dc.ColumnName}
+            Dim gridTable As New GridEXTable
+            For Each dc As DataColumn In Table.Columns
+                Dim col As New DataGridViewTextBoxColumn With {.HeaderText = dc.Caption, .Name = dc.ColumnName, .ValueType = dc.DataType}
                 Columns.Add(col)
-                table.Columns.Add(New GridEXColumn(col))
+                gridTable.Columns.Add(New GridEXColumn(col))
             Next
-            Tables.Add(table)
+            Tables.Add(gridTable)
+            Syncing = False
+            Refetch()
         End Sub
 
         ''' <summary>
@@ -224,15 +256,59 @@ Namespace Janus.Windows.GridEX
         End Property
 
         Public Function GetRow(ByVal i As Integer) As GridEXRow
-            Dim view As DataRowView = TryCast(Rows(i).DataBoundItem, DataRowView)
-            Return New GridEXRow(Rows(i), If(view Is Nothing, -1, BoundTable.Rows.IndexOf(view.Row)))
+            Dim dr As DataRow = TryCast(Rows(i).Tag, DataRow)
+            Return New GridEXRow(Rows(i), If(dr Is Nothing, -1, Table.Rows.IndexOf(dr)))
         End Function
 
         ''' <summary>
-        ''' Shows the bound table's current rows; the rows follow the table's changes already.
+        ''' Shows the bound table's current rows.
         ''' </summary>
         Public Sub Refetch()
-            Invalidate()
+            If Table Is Nothing OrElse Columns.Count <> Table.Columns.Count Then Exit Sub
+            Syncing = True
+            Rows.Clear()
+            For Each dr As DataRow In Table.Rows
+                If dr.RowState <> DataRowState.Deleted Then
+                    Dim i As Integer = Rows.Add(dr.ItemArray)
+                    Rows(i).Tag = dr
+                End If
+            Next
+            Syncing = False
+        End Sub
+
+        Private Sub Table_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles Table.RowChanged, Table.RowDeleted, Table.TableCleared
+            If Not Syncing Then Refetch()
+        End Sub
+
+        ''' <summary>
+        ''' Writes a grid row into its table row, adding the table row for a row that the user added.
+        ''' </summary>
+        Private Sub SyncRow(ByVal row As DataGridViewRow)
+            If Syncing OrElse Table Is Nothing OrElse row Is Nothing OrElse row.IsNewRow OrElse row.Index < 0 Then Exit Sub
+            Syncing = True
+            Try
+                Dim dr As DataRow = TryCast(row.Tag, DataRow)
+                If dr Is Nothing Then dr = Table.NewRow()
+                For i As Integer = 0 To Math.Min(Columns.Count, Table.Columns.Count) - 1
+                    dr(i) = If(row.Cells(i).Value, DBNull.Value)
+                Next
+                If row.Tag Is Nothing Then
+                    Table.Rows.Add(dr)
+                    row.Tag = dr
+                End If
+            Finally
+                Syncing = False
+            End Try
+        End Sub
+
+        Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellValueChanged(e)
+            If e.RowIndex >= 0 Then SyncRow(Rows(e.RowIndex))
+        End Sub
+
+        Protected Overrides Sub OnRowValidated(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnRowValidated(e)
+            If e.RowIndex >= 0 AndAlso e.RowIndex < Rows.Count Then SyncRow(Rows(e.RowIndex))
         End Sub
 
         ''' <summary>
@@ -241,7 +317,7 @@ Namespace Janus.Windows.GridEX
         Public Sub UpdateData()
             CommitDropDown()
             EndEdit()
-            If DataSource IsNot Nothing Then BindingContext(DataSource, DataMember).EndCurrentEdit()
+            SyncRow(CurrentRow)
         End Sub
 
         ''' <summary>
@@ -249,8 +325,12 @@ Namespace Janus.Windows.GridEX
         ''' </summary>
         Public Sub Delete()
             If AllowDelete <> InheritableBoolean.True OrElse CurrentRow Is Nothing OrElse CurrentRow.IsNewRow Then Exit Sub
-            Dim view As DataRowView = TryCast(CurrentRow.DataBoundItem, DataRowView)
-            If view IsNot Nothing Then view.Row.Table.Rows.Remove(view.Row)
+            Dim dr As DataRow = TryCast(CurrentRow.Tag, DataRow)
+            If dr IsNot Nothing Then
+                Table.Rows.Remove(dr)
+            Else
+                Rows.Remove(CurrentRow)
+            End If
         End Sub
 
         Private Function GridColumn(ByVal index As Integer) As GridEXColumn
@@ -288,9 +368,7 @@ Namespace Janus.Windows.GridEX
             e.Cancel = True
             DropDownCell = Rows(e.RowIndex).Cells(e.ColumnIndex)
             DropDown.Items.Clear()
-            For Each item As GridEXValueListItem In col.ValueList
-                DropDown.Items.Add(item)
-            Next
+            DropDown.Items.AddRange(col.ValueList.ToArray())
             DropDown.SelectedItem = col.ValueList.FindByValue(DropDownCell.Value)
             DropDown.Bounds = GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
             DropDown.Visible = True
@@ -308,23 +386,14 @@ Namespace Janus.Windows.GridEX
         End Sub
 
         ''' <summary>
-        ''' Stores the chosen item's value in the cell and in the bound row.
+        ''' Stores the chosen item's value in the cell, and so in the table.
         ''' </summary>
         Private Sub CommitDropDown()
             If DropDownCell Is Nothing OrElse DropDown.SelectedItem Is Nothing Then Exit Sub
             Dim cell As DataGridViewCell = DropDownCell
-            Dim value As Object = CType(DropDown.SelectedItem, GridEXValueListItem).Value
             DropDownCell = Nothing
             DropDown.Visible = False
-            CurrentCell = cell
-            Dim view As DataRowView = TryCast(cell.OwningRow.DataBoundItem, DataRowView)
-            If view IsNot Nothing Then
-                view(cell.OwningColumn.DataPropertyName) = value
-                view.EndEdit()
-            Else
-                cell.Value = value
-            End If
-            InvalidateRow(cell.RowIndex)
+            cell.Value = CType(DropDown.SelectedItem, GridEXValueListItem).Value
         End Sub
     End Class
 
