@@ -187,9 +187,10 @@ Public Class clsDefinitions
                             (String.Compare(strFieldName, Boolean.TrueString, True) = 0)
                 strFieldName = String.Empty
                 If DR.Item(2) IsNot Nothing Then strFieldName = CType(DR.Item(2), String)
-                ' The "delete only matchcode" label is stored as "..". Display names with no
-                ' matching field are stored as ".", which SaveToDataSet shows as the delete label.
-                If strFieldName = IIf(AM.GetGUILanguage = enumActVersion.German, "{nur Suchzeichen löschen}", "{delete only matchcode}") Then
+                ' The "delete only matchcode" label, or the ".." that its list item stores, is read
+                ' as "..". Display names with no matching field are stored as ".", which
+                ' SaveToDataSet shows as the delete label.
+                If strFieldName = IIf(AM.GetGUILanguage = enumActVersion.German, "{nur Suchzeichen löschen}", "{delete only matchcode}") OrElse strFieldName = ".." Then
                     strFieldName = ".."
                 Else
                     strFieldName = ActFields.FieldFromDisplayName(strFieldName)

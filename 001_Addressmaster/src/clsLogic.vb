@@ -204,7 +204,8 @@ Public Class clsLogic
         ' after the last delimiter (end -1).
         intStart = -1 * intLenDelimiter
         Do
-            intEnd = strBuffer.IndexOf(strDelimiter, intStart + intLenDelimiter)
+            ' With no delimiter the whole text is one row.
+            intEnd = If(intLenDelimiter = 0, -1, strBuffer.IndexOf(strDelimiter, intStart + intLenDelimiter))
             ' Two delimiters in a row leave a zero-length row; the start only moves forward, so
             ' empty lines never become rows.
             If intEnd = intStart + intLenDelimiter Then

@@ -27,31 +27,36 @@ Module Helpers
     Public Sub WhileOpen(ByVal Action As Action, ByVal OnDialog As Action(Of formMain))
         Dim Done As Boolean = False
         Dim Failure As Exception = Nothing
-        Dim Tick As New Timer With {.Interval = 200}
-        AddHandler Tick.Tick, Sub()
-                                  For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                      If Not TypeOf f Is formMain AndAlso f.Modal Then
-                                          Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                          Messages.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
-                                          f.Close()
-                                          Exit Sub
-                                      End If
-                                  Next
-                                  Dim Dialog As formMain = Application.OpenForms.OfType(Of formMain).FirstOrDefault()
-                                  If Dialog Is Nothing OrElse Not Dialog.Visible OrElse Done Then Exit Sub
-                                  Done = True
-                                  Try
-                                      OnDialog(Dialog)
-                                  Catch ex As Exception
-                                      Failure = ex
-                                  End Try
-                                  Dialog.Close()
-                              End Sub
-        Tick.Start()
+        ' Two timers: one does not tick again while its own handler waits in a message box.
+        Dim BoxTick As New Timer With {.Interval = 100}
+        Dim DialogTick As New Timer With {.Interval = 200}
+        AddHandler BoxTick.Tick, Sub()
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         If Not TypeOf f Is formMain AndAlso f.Modal Then
+                                             Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                             Messages.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+                                             f.Close()
+                                         End If
+                                     Next
+                                 End Sub
+        AddHandler DialogTick.Tick, Sub()
+                                        Dim Dialog As formMain = Application.OpenForms.OfType(Of formMain).FirstOrDefault()
+                                        If Dialog Is Nothing OrElse Not Dialog.Visible OrElse Done Then Exit Sub
+                                        Done = True
+                                        Try
+                                            OnDialog(Dialog)
+                                        Catch ex As Exception
+                                            Failure = ex
+                                        End Try
+                                        Dialog.Close()
+                                    End Sub
+        BoxTick.Start()
+        DialogTick.Start()
         Try
             Action()
         Finally
-            Tick.Dispose()
+            BoxTick.Dispose()
+            DialogTick.Dispose()
         End Try
         If Failure IsNot Nothing Then Throw New Exception("In the dialog: " & Failure.Message, Failure)
         Assert.True(Done, "The dialog did not open.")
