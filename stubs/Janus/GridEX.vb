@@ -290,6 +290,8 @@ Namespace Janus.Windows.GridEX
                 Dim dr As DataRow = TryCast(row.Tag, DataRow)
                 If dr Is Nothing Then dr = Table.NewRow()
                 For i As Integer = 0 To Math.Min(Columns.Count, Table.Columns.Count) - 1
+                    ' A row that the user adds gets the column's default value in its empty cells.
+                    If row.Tag Is Nothing AndAlso row.Cells(i).Value Is Nothing Then row.Cells(i).Value = GridColumn(i)?.DefaultValue
                     dr(i) = If(row.Cells(i).Value, DBNull.Value)
                 Next
                 If row.Tag Is Nothing Then
@@ -337,13 +339,6 @@ Namespace Janus.Windows.GridEX
             If Tables.Count = 0 OrElse index < 0 OrElse index >= Tables(0).Columns.Count Then Return Nothing
             Return Tables(0).Columns(index)
         End Function
-
-        Protected Overrides Sub OnDefaultValuesNeeded(ByVal e As DataGridViewRowEventArgs)
-            MyBase.OnDefaultValuesNeeded(e)
-            For i As Integer = 0 To Columns.Count - 1
-                If GridColumn(i)?.DefaultValue IsNot Nothing Then e.Row.Cells(i).Value = GridColumn(i).DefaultValue
-            Next
-        End Sub
 
         Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
             MyBase.OnCellFormatting(e)
