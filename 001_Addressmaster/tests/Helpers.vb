@@ -30,9 +30,10 @@ Module Helpers
         ' Two timers: one does not tick again while its own handler waits in a message box.
         Dim BoxTick As New Timer With {.Interval = 100}
         Dim DialogTick As New Timer With {.Interval = 200}
+        Dim Closed As New HashSet(Of Form)
         AddHandler BoxTick.Tick, Sub()
                                      For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                         If Not TypeOf f Is formMain AndAlso f.Modal Then
+                                         If Not TypeOf f Is formMain AndAlso f.Modal AndAlso Closed.Add(f) Then
                                              Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                              Messages.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
                                              f.Close()

@@ -202,14 +202,10 @@ Namespace Act.Framework.Phones
 
     Public Class PhoneNumber
         Public ReadOnly Number As String
-        Public ReadOnly RawNumber As String
-        Public ReadOnly Format As Object
         Public ReadOnly CountryCode As Integer
 
         Public Sub New(ByVal number As String, ByVal rawNumber As String, ByVal format As Object, ByVal countryCode As Integer)
             Me.Number = number
-            Me.RawNumber = rawNumber
-            Me.Format = format
             Me.CountryCode = countryCode
         End Sub
 

@@ -3,9 +3,7 @@
 Namespace Janus.Windows.Common
 
     Public Enum VisualStyle
-        Standard
         Office2003
-        Office2007
     End Enum
 
     Public Class JanusColorScheme

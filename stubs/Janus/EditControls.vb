@@ -6,8 +6,6 @@ Namespace Janus.Windows.EditControls
 
     Public Enum TextAlignment
         Near
-        Center
-        Far
     End Enum
 
     Public Class UIButton
@@ -16,7 +14,7 @@ Namespace Janus.Windows.EditControls
         Private _Icon As Icon
 
         Public Property ImageSize As Size = New Size(16, 16)
-        Public Property TextHorizontalAlignment As TextAlignment = TextAlignment.Center
+        Public Property TextHorizontalAlignment As TextAlignment
         Public Property VisualStyle As Janus.Windows.UI.VisualStyle
         Public Property VisualStyleManager As VisualStyleManager
 

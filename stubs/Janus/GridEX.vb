@@ -5,32 +5,26 @@ Imports Janus.Windows.Common
 Namespace Janus.Windows.GridEX
 
     Public Enum InheritableBoolean
-        [Default]
         [False]
         [True]
     End Enum
 
     Public Enum VisualStyle
-        Standard
         Office2003
         Office2007
     End Enum
 
     Public Enum GroupRowVisualStyle
-        [Default]
         UseControlStyle
     End Enum
 
     Public Enum EditType
-        [Default]
         TextBox
         DropDownList
     End Enum
 
     Public Enum TextAlignment
         Near
-        Center
-        Far
     End Enum
 
     Public Class GridEXVisualStyleAreas

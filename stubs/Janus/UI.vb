@@ -3,14 +3,10 @@
 Namespace Janus.Windows.UI
 
     Public Enum VisualStyle
-        Standard
         Office2003
-        Office2007
     End Enum
 
     Public Enum TriState
-        [Default]
-        [False]
         [True]
     End Enum
 
@@ -19,9 +15,7 @@ End Namespace
 Namespace Janus.Windows.UI.Dock
 
     Public Enum PanelVisualStyle
-        Standard
         Office2003
-        Office2007
     End Enum
 
 End Namespace
@@ -29,9 +23,7 @@ End Namespace
 Namespace Janus.Windows.UI.Tab
 
     Public Enum TabVisualStyle
-        Standard
         Office2003
-        Office2007
     End Enum
 
     Public Class TabEventArgs
@@ -85,7 +77,6 @@ Namespace Janus.Windows.UI.Tab
     Public Class UITabPage
         Inherits TabPage
 
-        Private _Owner As TabControl
         Private _TabVisible As Boolean = True
 
         Public Property AllowClose As Boolean = True
@@ -96,7 +87,7 @@ Namespace Janus.Windows.UI.Tab
         Public Property Icon As Icon
 
         ''' <summary>
-        ''' False takes the page out of its tab control; True puts it back at the end.
+        ''' False takes the page out of its tab control.
         ''' </summary>
         Public Property TabVisible As Boolean
             Get
@@ -104,12 +95,7 @@ Namespace Janus.Windows.UI.Tab
             End Get
             Set(ByVal value As Boolean)
                 _TabVisible = value
-                If Not value AndAlso TypeOf Parent Is TabControl Then
-                    _Owner = CType(Parent, TabControl)
-                    _Owner.TabPages.Remove(Me)
-                ElseIf value AndAlso _Owner IsNot Nothing AndAlso Not _Owner.TabPages.Contains(Me) Then
-                    _Owner.TabPages.Add(Me)
-                End If
+                If Not value AndAlso TypeOf Parent Is TabControl Then CType(Parent, TabControl).TabPages.Remove(Me)
             End Set
         End Property
     End Class
