@@ -70,7 +70,17 @@ Namespace Janus.Windows.UI.Tab
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
+        ''' <summary>
+        ''' The pages' icons are shown beside their texts.
+        ''' </summary>
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            ImageList = New ImageList
+            For Each page As UITabPage In TabPages.OfType(Of UITabPage)()
+                If page.Icon IsNot Nothing Then
+                    ImageList.Images.Add(page.Icon)
+                    page.ImageIndex = ImageList.Images.Count - 1
+                End If
+            Next
         End Sub
     End Class
 
@@ -81,9 +91,6 @@ Namespace Janus.Windows.UI.Tab
 
         Public Property AllowClose As Boolean = True
 
-        ''' <summary>
-        ''' The base tab page shows no icon beside its text; the value is held.
-        ''' </summary>
         Public Property Icon As Icon
 
         ''' <summary>
