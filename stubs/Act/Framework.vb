@@ -173,9 +173,10 @@ Namespace Act.Framework.Contacts
             End Get
             Set(ByVal value As String)
                 Fields.Item("TBL_CONTACT.FULLNAME", True) = value
-                Dim last As Integer = value.Trim.LastIndexOf(" "c)
-                Fields.Item("TBL_CONTACT.FIRSTNAME", True) = If(last < 0, "", value.Trim.Substring(0, last))
-                Fields.Item("TBL_CONTACT.LASTNAME", True) = value.Trim.Substring(last + 1)
+                Dim name As String = value.Trim
+                Dim last As Integer = name.LastIndexOf(" "c)
+                Fields.Item("TBL_CONTACT.FIRSTNAME", True) = If(last < 0, "", name.Substring(0, last))
+                Fields.Item("TBL_CONTACT.LASTNAME", True) = name.Substring(last + 1)
             End Set
         End Property
 
