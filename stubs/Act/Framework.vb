@@ -106,8 +106,14 @@ Namespace Act.Framework.Contacts
             Return New Contact(Me)
         End Function
 
+        ''' <summary>
+        ''' Raised when a contact is saved; the host window shows the current contact again.
+        ''' </summary>
+        Public Event ContactSaved As EventHandler
+
         Friend Sub Save(ByVal contact As Contact)
             If Not Saved.Contains(contact) Then Saved.Add(contact)
+            RaiseEvent ContactSaved(contact, EventArgs.Empty)
         End Sub
 
         Public Function GetDuplicateContacts(ByVal contact As Contact, ByVal checkSaved As Boolean) As ContactList

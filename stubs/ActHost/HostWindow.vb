@@ -24,6 +24,7 @@ Public Class HostWindow
         Controls.Add(FieldList)
         Controls.Add(App.ToolBars(ActApplication.ContactDetailToolBar))
         AddHandler App.CurrentView.Refreshed, Sub() ShowContact()
+        AddHandler App.ActFramework.Contacts.ContactSaved, Sub() ShowContact()
         LoadPlugins()
     End Sub
 
@@ -58,14 +59,6 @@ Public Class HostWindow
         MyBase.OnShown(e)
         ShowContact()
         App.OnCurrentViewChanged()
-    End Sub
-
-    ''' <summary>
-    ''' The dialog of a plug-in may have changed the contact.
-    ''' </summary>
-    Protected Overrides Sub OnActivated(ByVal e As EventArgs)
-        MyBase.OnActivated(e)
-        ShowContact()
     End Sub
 
     Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
