@@ -80,6 +80,23 @@ Public Class ContactTests
     End Sub
 
     <Fact>
+    Public Sub DeclinedDuplicateIsNotAddedAndTheCurrentContactStays()
+        Dim App As Act.UI.ActApplication = Nothing
+        Dim Plugin As clsPlugin = LoadPlugin(App)
+        Plugin.AM.gLicenser.Licensed = True
+        Plugin.AM.gLicenser.KeyData.VersionMajor = App.Version.Major
+        Dim Current As Act.Framework.Contacts.Contact = App.ApplicationState.CurrentContact
+        Current.FullName = "Max Mustermann"
+        Current.Update()
+        Messages.Clear()
+        Clipboard.SetText(Address)
+        WhileOpen(Sub() PluginButton(App).PerformClick(), Sub(Dialog) Dialog.cmdNewContact.PerformClick(), DialogResult.No)
+        Assert.Equal({"Attention! Record is a duplicate. Add new?"}, Messages)
+        Assert.Same(Current, App.ApplicationState.CurrentContact)
+        Assert.False(App.ActFramework.Contacts.HasDuplicates(Current, True))
+    End Sub
+
+    <Fact>
     Public Sub YesNoRuleSetsItsBooleanField()
         Dim Ini As String = "[YesNo1]" & vbLf & "ActField = TBL_CONTACT.NEWSLETTER" & vbLf & "StartsWith=Newsletter" & vbLf & "ContainsValue=""ja""" & vbLf
         Dim App As Act.UI.ActApplication = ClickWith(Address & vbCrLf & "Newsletter: ja", True, True, Ini)

@@ -22,9 +22,9 @@ Module Helpers
 
     ''' <summary>
     ''' Starts Action, which opens a modal formMain; OnDialog is run in it, then it is closed. A
-    ''' message box that opens meanwhile is closed and its text kept in Messages.
+    ''' message box that opens meanwhile is answered with Answer and its text kept in Messages.
     ''' </summary>
-    Public Sub WhileOpen(ByVal Action As Action, ByVal OnDialog As Action(Of formMain))
+    Public Sub WhileOpen(ByVal Action As Action, ByVal OnDialog As Action(Of formMain), Optional ByVal Answer As DialogResult = DialogResult.Cancel)
         Dim Done As Boolean = False
         Dim Failure As Exception = Nothing
         ' Two timers: one does not tick again while its own handler waits in a message box.
@@ -36,7 +36,7 @@ Module Helpers
                                          If Not TypeOf f Is formMain AndAlso f.Modal AndAlso Closed.Add(f) Then
                                              Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                              Messages.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
-                                             f.Close()
+                                             f.DialogResult = Answer
                                          End If
                                      Next
                                  End Sub

@@ -29,26 +29,74 @@ Public Class RecognitionTests
         Return clsLogic.FoundClipRows.col.Cast(Of clsClipRow).Select(Function(r) r.Text & " = " & r.ActFieldName).ToList()
     End Function
 
-    <Fact>
-    Public Sub ClipboardIsRecognisedIntoTheGridWithFlaggedRowsOnBeige()
+    ''' <summary>
+    ''' Opens the dialog in English as the plug-in does, on Text in the clipboard, and runs OnDialog in it.
+    ''' </summary>
+    Private Shared Sub OpenOn(ByVal Text As String, ByVal OnDialog As Action(Of formMain))
         Dim App As Act.UI.ActApplication = Nothing
         Dim Plugin As clsPlugin = LoadPlugin(App)
         Plugin.AM.GUILanguage = enumActVersion.US
-        Clipboard.SetText("Acme Inc." & vbLf & "John Smith" & vbLf & "1 Main Street" & vbLf & "Springfield, IL 62701")
+        Clipboard.SetText(Text)
+        WhileOpen(Sub() PluginButton(App).PerformClick(), OnDialog)
+    End Sub
+
+    <Fact>
+    Public Sub ClipboardIsRecognisedIntoTheGridWithFlaggedRowsOnBeige()
         Dim Rows As New List(Of String)
-        WhileOpen(Sub() PluginButton(App).PerformClick(),
-                  Sub(Dialog)
-                      Assert.Equal("Acme Inc." & vbCrLf & "John Smith", Dialog.EditBoxClipboard.Text.Substring(0, 21))
-                      Assert.Equal(Dialog.EditBoxClipboard.Text, Dialog.EditClipDelimiter.Text)
-                      For i As Integer = 0 To Dialog.GridMain.RowCount - 1
-                          Dim Row As DataRow = clsLogic.DataSet_ClipRows.Tables(0).Rows(Dialog.GridMain.GetRow(i).RowIndex)
-                          Dim Flagged As Boolean = Not CType(Row(2), Color).Equals(Color.Empty)
-                          Rows.Add(Row(0) & " = " & Row(1) & If(Flagged, " (" & CType(Row(2), Color).Name & ")", ""))
-                          Assert.Equal(If(Flagged, Color.Beige, Color.Empty), Dialog.GridMain.GetRow(i).RowStyle.BackColor)
-                      Next
-                  End Sub)
+        OpenOn("Acme Inc." & vbLf & "John Smith" & vbLf & "1 Main Street" & vbLf & "Springfield, IL 62701",
+               Sub(Dialog)
+                   Assert.Equal("Acme Inc." & vbCrLf & "John Smith", Dialog.EditBoxClipboard.Text.Substring(0, 21))
+                   Assert.Equal(Dialog.EditBoxClipboard.Text, Dialog.EditClipDelimiter.Text)
+                   For i As Integer = 0 To Dialog.GridMain.RowCount - 1
+                       Dim Row As DataRow = clsLogic.DataSet_ClipRows.Tables(0).Rows(Dialog.GridMain.GetRow(i).RowIndex)
+                       Dim Flagged As Boolean = Not CType(Row(2), Color).Equals(Color.Empty)
+                       Rows.Add(Row(0) & " = " & Row(1) & If(Flagged, " (" & CType(Row(2), Color).Name & ")", ""))
+                       Assert.Equal(If(Flagged, Color.Beige, Color.Empty), Dialog.GridMain.GetRow(i).RowStyle.BackColor)
+                   Next
+               End Sub)
         Assert.Equal({"Acme Inc. = Contact", "John Smith = Contact (Green)", "1 Main Street = Address 1", "Springfield = City",
                       "IL = State", "62701 = ZIP Code", "USA = Country"}, Rows)
+    End Sub
+
+    ''' <summary>
+    ''' The dialog's grid rows as "text = field".
+    ''' </summary>
+    Private Shared Function GridRows(ByVal Dialog As formMain) As List(Of String)
+        Return Enumerable.Range(0, Dialog.GridMain.RowCount).Select(Function(i) clsLogic.DataSet_ClipRows.Tables(0).Rows(Dialog.GridMain.GetRow(i).RowIndex)).
+            Select(Function(Row) CStr(Row(0)) & " = " & CStr(Row(1))).ToList()
+    End Function
+
+    <Fact>
+    Public Sub WithoutADelimiterTheDelimiterTabOpensAndTheTypedDelimiterIsUsed()
+        Dim Rows As List(Of String) = Nothing
+        Try
+            OpenOn("Muster GmbH / Hans Meier / Seestrasse 5 / 8002 Zürich",
+                   Sub(Dialog)
+                       Assert.Same(Dialog.UiTabPage2, Dialog.UiTabMain.SelectedTab)
+                       Dialog.comboDelimiter.Text = " / "
+                       Dialog.cmdDelimiterContinue.PerformClick()
+                       Rows = GridRows(Dialog)
+                   End Sub)
+        Finally
+            ' The dialog saved the delimiter in its settings file on closing; the other tests run without it.
+            clsLogic.UseUserDelimiter = False
+            clsLogic.strUserDelimiter = ""
+            clsLogic.SaveConfig(AppStr.Path.Cfg)
+        End Try
+        Assert.Equal({"Muster GmbH = Company", "Hans Meier = Contact", "Seestrasse 5 = Address 1", "8002 = ZIP Code", "Zürich = City", "Österreich = Country"}, Rows)
+    End Sub
+
+    <Fact>
+    Public Sub EditedClipboardTextIsRecognisedWhenTheBoxIsLeft()
+        Dim Rows As List(Of String) = Nothing
+        OpenOn("Acme Inc." & vbLf & "John Smith",
+               Sub(Dialog)
+                   Dialog.EditBoxClipboard.Focus()
+                   Dialog.EditBoxClipboard.Text = "Muster AG" & vbCrLf & "Max Mustermann" & vbCrLf & "10115 Berlin"
+                   Dialog.cmdAddContact.Focus()
+                   Rows = GridRows(Dialog)
+               End Sub)
+        Assert.Equal({"Muster AG = Company", "Max Mustermann = Contact", "10115 = ZIP Code", "Berlin = City", "Deutschland = Country"}, Rows)
     End Sub
 
     <Fact>
