@@ -302,6 +302,15 @@ Namespace Janus.Windows.GridEX
             If e.RowIndex >= 0 Then SyncRow(Rows(e.RowIndex))
         End Sub
 
+        ''' <summary>
+        ''' Under Mono the row that the user typed into is still the new row when its value changes;
+        ''' it is written once the grid has added the next new row below it.
+        ''' </summary>
+        Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+            MyBase.OnUserAddedRow(e)
+            If e.Row.Index > 0 Then SyncRow(Rows(e.Row.Index - 1))
+        End Sub
+
         Protected Overrides Sub OnRowValidated(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnRowValidated(e)
             If e.RowIndex >= 0 AndAlso e.RowIndex < Rows.Count Then SyncRow(Rows(e.RowIndex))
