@@ -1500,6 +1500,7 @@ Public Class clsLogic
 
         Try
             strTemp = strWeb.ToLower
+            If strTemp.IndexOf("https://") >= 0 Then strHttp = "https://"
             intStart = strTemp.IndexOf(strHttp)
             If intStart < 0 Then
                 intStart = strTemp.IndexOf("."c, 1)
@@ -1514,7 +1515,7 @@ Public Class clsLogic
                     End If
                 Next
             Else
-                intStart += 7
+                intStart += strHttp.Length
                 intEnd = intStart
             End If
 

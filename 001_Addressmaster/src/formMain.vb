@@ -353,11 +353,12 @@ Public Class formMain
     GridZusatzDef.Tables(0).Columns(1).EditType = Janus.Windows.GridEX.EditType.DropDownList
     GridZusatzDef.Tables(0).Columns(1).HasValueList = True
     GridZusatzDef.Tables(0).Columns(1).LimitToList = True
-    GridZusatzDef.Tables(0).Columns(1).DefaultValue = IIf(AM.GetGUILanguage = enumActVersion.German, "{ignorieren}", "{ignore}")
+    ' New rows store the values of the "{ignore}" and "{delete}" list items.
+    GridZusatzDef.Tables(0).Columns(1).DefaultValue = Boolean.TrueString
     GridZusatzDef.Tables(0).Columns(2).EditType = Janus.Windows.GridEX.EditType.DropDownList
     GridZusatzDef.Tables(0).Columns(2).HasValueList = True
     GridZusatzDef.Tables(0).Columns(2).LimitToList = True
-    GridZusatzDef.Tables(0).Columns(2).DefaultValue = IIf(AM.GetGUILanguage = enumActVersion.German, "{löschen}", "{delete}")
+    GridZusatzDef.Tables(0).Columns(2).DefaultValue = "."
 
     Dim glGridMain As Janus.Windows.GridEX.GridEXValueListItemCollection
     Dim glDefault As Janus.Windows.GridEX.GridEXValueListItemCollection
@@ -512,7 +513,7 @@ Public Class formMain
     Dim ii As Integer
     Dim jj As Integer
     Dim dd As Integer
-    Dim countryRow As Integer
+    Dim countryRow As Integer = -1
     Dim Current_Salutation As String
     Dim Old_Salutation As String
     Dim strLetterSalutation As String = String.Empty
@@ -637,7 +638,7 @@ Public Class formMain
                 ' A business country row overrides the prefix, compared in upper case against
                 ' German country names only. For example, "+43 1 234" with country "Schweiz" is
                 ' stored with code 41.
-                If countryRow > 0 Then
+                If countryRow >= 0 Then
                   If clsLogic.FoundClipRows(countryRow).Text.ToUpper = "DEUTSCHLAND" Then
                     CountryCode = 49
                   ElseIf clsLogic.FoundClipRows(countryRow).Text.ToUpper = "ÖSTERREICH" Then

@@ -192,6 +192,24 @@ Public Class RecognitionTests
     End Sub
 
     <Fact>
+    Public Sub ARowTypedIntoTheDefinitionsGridStartsOnTheIgnoreItem()
+        Dim Chosen As List(Of String) = Nothing
+        OpenOn("Muster AG" & vbLf & "Max Mustermann",
+               Sub(Dialog)
+                   Dialog.UiTabMain.SelectedTab = Dialog.UiTabPage3
+                   Dim Grid As Janus.Windows.GridEX.GridEX = Dialog.GridZusatzDef
+                   Grid.CurrentCell = Grid.Rows(Grid.NewRowIndex).Cells(0)
+                   Grid.BeginEdit(False)
+                   Grid.EditingControl.Text = "Kd-Nr"
+                   Grid.NotifyCurrentCellDirty(True)
+                   Grid.EndEdit()
+                   Dim Row As DataRow = clsLogic.DataSet_Defs.Tables(0).Rows.Cast(Of DataRow).Last()
+                   Chosen = Grid.Tables(0).Columns(1).ValueList.Where(Function(Item) Item.Value.Equals(Row(1))).Select(Function(Item) Item.Text).ToList()
+               End Sub)
+        Assert.Equal({"{ignore}"}, Chosen)
+    End Sub
+
+    <Fact>
     Public Sub SettingsAndDefinitionsFilesReadBackAsWritten()
         Dim Cfg As String = Path.GetTempFileName()
         File.WriteAllText(Cfg, "<Config><Delimiter>|</Delimiter><UseDelimiter>True</UseDelimiter><UseDefinitions>true</UseDefinitions>" &
