@@ -363,6 +363,7 @@ Public Class clsLogic
         Dim digit As Integer
         Dim pos As Integer
         Dim intPhoneMobileFax As Integer
+        Dim blnPrevSplit As Boolean = False
         Dim orig As String
         Dim small As String
         Dim popu As String
@@ -580,9 +581,11 @@ Public Class clsLogic
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 'Zahlen in "ernste" Rückschlüsse einbeziehen
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+                ' A postal code split off its city in the previous row does not count: that city was
+                ' already appended as its own row.
                 If pos > 2 And Not prev Is Nothing Then
                     digit = Nums(prev.Text)
-                    If digit > 3 And digit < 6 And prev.Text.Length = digit Then
+                    If digit > 3 And digit < 6 And prev.Text.Length = digit And Not blnPrevSplit Then
                         If Nums(curRow.Text) <= 5 Then .City += 10
                     End If
 
@@ -844,6 +847,7 @@ Public Class clsLogic
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             'brake up strange zip-city combinations e.g. 4600Wels
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+            blnPrevSplit = False
             If orig.Length > 3 AndAlso digit < 7 Then
                 digit = 0
                 If orig.Length > 4 AndAlso Nums(orig.Substring(0, 5)) = 5 Then
@@ -861,6 +865,7 @@ Public Class clsLogic
                         ' by this loop.
                         FoundClipRows.Add(next_Row)
                         curRow.Text = orig.Substring(0, digit)
+                        blnPrevSplit = True
                     End If
                 End If
             End If

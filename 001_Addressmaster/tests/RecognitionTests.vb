@@ -125,6 +125,8 @@ Public Class RecognitionTests
         Dim Swiss As List(Of String) = Recognise("Muster AG" & vbLf & "Max Mustermann" & vbLf & "Bahnhofstrasse 1" & vbLf & "CH - 8001 Zürich")
         Assert.Contains("8001 = TBL_CONTACT.BUSINESS_POSTALCODE", Swiss)
         Assert.Contains("Schweiz = TBL_CONTACT.BUSINESS_COUNTRYNAME", Swiss)
+        ' A country row under the postal code and city stays the country.
+        Assert.Contains("Schweiz = TBL_CONTACT.BUSINESS_COUNTRYNAME", Recognise("Muster AG" & vbLf & "Max Mustermann" & vbLf & "Bahnhofstrasse 1" & vbLf & "8001 Zürich" & vbLf & "Schweiz"))
         ' No country: four digits give StdCountry4Digits, five StdCountry5Digits.
         Assert.Contains("Österreich = TBL_CONTACT.BUSINESS_COUNTRYNAME", Recognise("Muster AG" & vbLf & "Max Mustermann" & vbLf & "Ring 1" & vbLf & "1010 Wien"))
         Assert.Contains("Deutschland = TBL_CONTACT.BUSINESS_COUNTRYNAME", Recognise("Muster AG" & vbLf & "Max Mustermann" & vbLf & "Ring 1" & vbLf & "10115 Berlin"))
