@@ -143,7 +143,7 @@ Public Class clsLogic
             'linken leerraum entfernen, irgendein trennzeichen markieren
             ''''''''''''''''''''''''''''''''''''''''''''
             If strClipboard.Replace(vbCrLf, vbLf).Trim(strSpecialChars(intCurr)).IndexOf(strSpecialChars(intCurr)) > 0 Then
-                strDelimiter = CStr(strSpecialChars(intCurr))
+                strDelimiter = strSpecialChars(intCurr)
                 Exit Sub
             End If
         Next
@@ -291,7 +291,7 @@ Public Class clsLogic
         Dim strOrg As String
         Dim strSmall As String
         Dim strCountry As String
-        Dim intNumeric() As Char = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
+        Dim strNumeric() As Char = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
 
         For intCurr = 0 To FoundClipRows.Count - 1
             row = FoundClipRows.Item(intCurr)
@@ -327,7 +327,7 @@ Public Class clsLogic
             'Hierzulande individuell bekannte Länderkennzeichen erkennen
             'Die Pos. im Text und die Gesamtlänge muss passen...
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-            digit = strOrg.IndexOfAny(intNumeric)
+            digit = strOrg.IndexOfAny(strNumeric)
             If (strSmall.StartsWith("d") AndAlso ((digit = 1 And strOrg.Length > 5) Or (digit = 2 And strOrg.Length > 6))) AndAlso IsNumeric(strOrg.Substring(digit, 5)) Then strCountry = "Deutschland"
             If (strSmall.StartsWith("a") AndAlso ((digit = 1 And strOrg.Length > 4) Or (digit = 2 And strOrg.Length > 5))) AndAlso IsNumeric(strOrg.Substring(digit, 4)) Then strCountry = "Österreich"
             If (strSmall.StartsWith("ch") AndAlso ((digit = 2 And strOrg.Length > 5) Or (digit = 3 And strOrg.Length > 6))) AndAlso IsNumeric(strOrg.Substring(digit, 4)) Then strCountry = "Schweiz"
@@ -366,11 +366,11 @@ Public Class clsLogic
         Dim blnPrevSplit As Boolean = False
         Dim orig As String
         Dim small As String
-        Dim popu As String
+        Dim padded As String
         Dim prev As clsClipRow
         Dim curRow As clsClipRow = Nothing
         Dim next_Row As clsClipRow
-        Dim intNumeric() As Char = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
+        Dim strNumeric() As Char = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
 
         Dim maxindex As Integer = FoundClipRows.Count - 1
         intPhoneMobileFax = 0
@@ -575,7 +575,7 @@ Public Class clsLogic
                     End If
                 Next
 
-                If curRow.Text.IndexOfAny(intNumeric) >= 0 Then .Company += 1
+                If curRow.Text.IndexOfAny(strNumeric) >= 0 Then .Company += 1
                 If curRow.Text.IndexOf("-"c) >= 0 Then .Company += 1
 
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -601,24 +601,24 @@ Public Class clsLogic
                 'auch organisationen bereits im namen an diesem exemplarsicher "bekannten"
                 'keywords erkennen
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-                popu = " " & small & " "
+                padded = " " & small & " "
                 If curRow.Text.IndexOf("*"c) >= 0 _
                 OrElse curRow.Text.IndexOf("!"c) >= 0 _
                 OrElse curRow.Text.IndexOf("+"c) >= 0 _
                 OrElse curRow.Text.IndexOf("?"c) >= 0 _
                 OrElse curRow.Text.IndexOf("&"c) >= 0 _
-                OrElse popu.IndexOf(" gmbh ") >= 0 _
-                OrElse popu.IndexOf(" ohg ") >= 0 _
-                OrElse popu.IndexOf(" ag ") >= 0 _
-                OrElse popu.IndexOf(" firma ") >= 0 _
-                OrElse popu.IndexOf("solution") >= 0 _
-                OrElse popu.IndexOf("enterprise") >= 0 _
-                OrElse popu.IndexOf("beratung") >= 0 _
-                OrElse popu.IndexOf("management") >= 0 _
-                OrElse popu.IndexOf("verwaltung") >= 0 _
-                OrElse popu.IndexOf("vertrieb") >= 0 _
-                OrElse popu.ToUpper.IndexOf("A.S.") >= 0 _
-                OrElse popu.IndexOf("ltd.") >= 0 _
+                OrElse padded.IndexOf(" gmbh ") >= 0 _
+                OrElse padded.IndexOf(" ohg ") >= 0 _
+                OrElse padded.IndexOf(" ag ") >= 0 _
+                OrElse padded.IndexOf(" firma ") >= 0 _
+                OrElse padded.IndexOf("solution") >= 0 _
+                OrElse padded.IndexOf("enterprise") >= 0 _
+                OrElse padded.IndexOf("beratung") >= 0 _
+                OrElse padded.IndexOf("management") >= 0 _
+                OrElse padded.IndexOf("verwaltung") >= 0 _
+                OrElse padded.IndexOf("vertrieb") >= 0 _
+                OrElse padded.ToUpper.IndexOf("A.S.") >= 0 _
+                OrElse padded.IndexOf("ltd.") >= 0 _
                 Then
                     .Company += 3
                     ' With one of the first two rows looking like a company, the other one is
@@ -630,28 +630,28 @@ Public Class clsLogic
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 'weitere sicher erkannt Keywords auch hier...
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-                If popu.IndexOf(" deutschland ") >= 0 _
-                OrElse popu.IndexOf(" germany ") >= 0 _
-                OrElse popu.IndexOf(" österreich ") >= 0 _
-                OrElse popu.IndexOf(" oesterreich ") >= 0 _
-                OrElse popu.IndexOf(" austria ") >= 0 _
-                OrElse popu.IndexOf(" swiss ") >= 0 _
-                OrElse popu.IndexOf(" switzerland ") >= 0 _
-                OrElse popu.IndexOf(" schweiz ") >= 0 _
-                OrElse popu.IndexOf(" usa ") >= 0 _
-                OrElse popu.IndexOf(" türkiye ") >= 0 _
+                If padded.IndexOf(" deutschland ") >= 0 _
+                OrElse padded.IndexOf(" germany ") >= 0 _
+                OrElse padded.IndexOf(" österreich ") >= 0 _
+                OrElse padded.IndexOf(" oesterreich ") >= 0 _
+                OrElse padded.IndexOf(" austria ") >= 0 _
+                OrElse padded.IndexOf(" swiss ") >= 0 _
+                OrElse padded.IndexOf(" switzerland ") >= 0 _
+                OrElse padded.IndexOf(" schweiz ") >= 0 _
+                OrElse padded.IndexOf(" usa ") >= 0 _
+                OrElse padded.IndexOf(" türkiye ") >= 0 _
                 Then
                     .Country += 6
                 End If
 
-                If pos > 2 And popu.IndexOf("land ") >= 0 Then
+                If pos > 2 And padded.IndexOf("land ") >= 0 Then
                     .Country += 3
                 End If
 
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 'Kontakt und Titel feststellen nebst Herr und Frau und Dr/ Prof
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-                If popu.IndexOf(" herr ") >= 0 OrElse popu.IndexOf(" frau ") >= 0 Then
+                If padded.IndexOf(" herr ") >= 0 OrElse padded.IndexOf(" frau ") >= 0 Then
                     .Salutation += 10
                     If curRow.Text.Length > 4 AndAlso _
                       Not small.EndsWith("dr.") AndAlso _
@@ -904,7 +904,7 @@ Public Class clsLogic
     End Sub
 
     Public Shared Sub FilterEmptysAndEquals()
-        Dim intCountryCorr As Integer
+        Dim intChar As Integer
         Dim pos1 As clsClipRow
         Dim pos2 As clsClipRow
         Dim small As String
@@ -973,16 +973,16 @@ Public Class clsLogic
                         intCntUpper2 = 0
                         intCntLower2 = 0
 
-                        For intCountryCorr = 0 To pos1.Text.Length - 1
-                            If Char.IsUpper(pos1.Text.Chars(intCountryCorr)) Then
+                        For intChar = 0 To pos1.Text.Length - 1
+                            If Char.IsUpper(pos1.Text.Chars(intChar)) Then
                                 intCntUpper1 += 1
                             End If
 
-                            If Char.IsUpper(pos2.Text.Chars(intCountryCorr)) Then
+                            If Char.IsUpper(pos2.Text.Chars(intChar)) Then
                                 intCntUpper2 += 1
                             End If
 
-                            If Char.IsLower(pos2.Text.Chars(intCountryCorr)) Then
+                            If Char.IsLower(pos2.Text.Chars(intChar)) Then
                                 intCntLower2 += 1
                             End If
                         Next
@@ -1038,8 +1038,7 @@ Public Class clsLogic
         Dim strSmall As String
         Dim ClipRow As clsClipRow
         Dim blnNeedsDefaultCountry As Boolean = True
-        Dim intCntDetectedAddressFields() As Boolean = {False, False, False}
-        Dim intCntUsedDefinitions() As Boolean = {False, False, False}
+        Dim blnDetectedAddressFields() As Boolean = {False, False, False}
         Dim intPostalCodeNumbers As Integer
 
         For intPos = 0 To FoundClipRows.Count - 1
@@ -1146,19 +1145,19 @@ Public Class clsLogic
             ' PostBox and Address rows both land here and are handed out as Address1, Address2,
             ' Address3 in row order; a fourth keeps the dummy name.
             If String.Compare(ClipRow.ActFieldName, AppStr.Act.Dummy.Address) = 0 Then
-                If intCntDetectedAddressFields(0) Then
-                    If intCntDetectedAddressFields(1) Then
-                        If Not intCntDetectedAddressFields(2) Then
+                If blnDetectedAddressFields(0) Then
+                    If blnDetectedAddressFields(1) Then
+                        If Not blnDetectedAddressFields(2) Then
                             ClipRow.ActFieldName = AppStr.Act.Address3
-                            intCntDetectedAddressFields(2) = True
+                            blnDetectedAddressFields(2) = True
                         End If
                     Else
                         ClipRow.ActFieldName = AppStr.Act.Address2
-                        intCntDetectedAddressFields(1) = True
+                        blnDetectedAddressFields(1) = True
                     End If
                 Else
                     ClipRow.ActFieldName = AppStr.Act.Address1
-                    intCntDetectedAddressFields(0) = True
+                    blnDetectedAddressFields(0) = True
                 End If
             End If
 
@@ -1282,8 +1281,8 @@ Public Class clsLogic
     Public Shared Sub PostProcessing()
         Dim intCurr As Integer
         Dim strNewText As String
-        Dim intStart As Integer
-        Dim intEnd As Integer
+        Dim intFirstName As Integer
+        Dim intLastName As Integer
         Dim intRow As Integer
         Dim pos1 As clsClipRow
         Dim pos2 As clsClipRow
@@ -1317,10 +1316,10 @@ Public Class clsLogic
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             'errechne vorname und nachname nach erkennung in einem wort name
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-            intStart = FoundClipRows.IndexByFieldname(AppStr.Act.Dummy.FirstName, 0)
-            intEnd = FoundClipRows.IndexByFieldname(AppStr.Act.Dummy.LastName, 0)
+            intFirstName = FoundClipRows.IndexByFieldname(AppStr.Act.Dummy.FirstName, 0)
+            intLastName = FoundClipRows.IndexByFieldname(AppStr.Act.Dummy.LastName, 0)
 
-            If intStart >= 0 Or intEnd >= 0 Then
+            If intFirstName >= 0 Or intLastName >= 0 Then
                 intCurr = 0
                 While intCurr >= 0
                     intCurr = FoundClipRows.IndexByFieldname(AppStr.Act.Name, intCurr)
@@ -1328,8 +1327,8 @@ Public Class clsLogic
                     If intCurr >= 0 Then
                         pos2 = FoundClipRows.Item(intCurr)
 
-                        If intStart >= 0 Then
-                            pos1 = FoundClipRows.Item(intStart)
+                        If intFirstName >= 0 Then
+                            pos1 = FoundClipRows.Item(intFirstName)
                             intRow = pos2.Text.IndexOf(pos1.Text)
 
                             ' A first name found inside a Name row is moved to the front.
@@ -1340,13 +1339,13 @@ Public Class clsLogic
                                 strNewText = pos1.Text & Space(1) & strNewText
                                 strNewText = strNewText.Replace(Space(2), Space(1))
                                 pos2.Text = strNewText.Trim
-                                FoundClipRows.RemoveAt(intStart)
+                                FoundClipRows.RemoveAt(intFirstName)
                                 Exit While
                             End If
                         End If
 
-                        If intEnd >= 0 Then
-                            pos1 = FoundClipRows.Item(intEnd)
+                        If intLastName >= 0 Then
+                            pos1 = FoundClipRows.Item(intLastName)
                             intRow = pos2.Text.IndexOf(pos1.Text)
 
                             ' A last name found inside a Name row is moved to the end, the same
@@ -1356,7 +1355,7 @@ Public Class clsLogic
                                 strNewText = strNewText & Space(1) & pos1.Text
                                 strNewText = strNewText.Replace(Space(2), Space(1))
                                 pos2.Text = strNewText.Trim
-                                FoundClipRows.RemoveAt(intEnd)
+                                FoundClipRows.RemoveAt(intLastName)
                                 Exit While
                             End If
                         End If
@@ -1369,27 +1368,27 @@ Public Class clsLogic
                 ' parts are joined first-then-last into whichever row comes earlier, and the other
                 ' row is removed.
                 If intCurr < 0 Then
-                    If intStart < 0 Then
-                        pos1 = FoundClipRows.Item(intEnd)
+                    If intFirstName < 0 Then
+                        pos1 = FoundClipRows.Item(intLastName)
                         pos1.ActFieldName = AppStr.Act.Name
 
-                    ElseIf intEnd < 0 Then
-                        pos1 = FoundClipRows.Item(intStart)
+                    ElseIf intLastName < 0 Then
+                        pos1 = FoundClipRows.Item(intFirstName)
                         pos1.ActFieldName = AppStr.Act.Name
 
                     Else
-                        pos1 = FoundClipRows.Item(intStart)
-                        pos2 = FoundClipRows.Item(intEnd)
+                        pos1 = FoundClipRows.Item(intFirstName)
+                        pos2 = FoundClipRows.Item(intLastName)
                         strNewText = pos1.Text & Space(1) & pos2.Text
 
-                        If intStart < intEnd Then
+                        If intFirstName < intLastName Then
                             pos1.ActFieldName = AppStr.Act.Name
                             pos1.Text = strNewText
-                            FoundClipRows.RemoveAt(intEnd)
+                            FoundClipRows.RemoveAt(intLastName)
                         Else
                             pos2.ActFieldName = AppStr.Act.Name
                             pos2.Text = strNewText
-                            FoundClipRows.RemoveAt(intStart)
+                            FoundClipRows.RemoveAt(intFirstName)
                         End If
 
                     End If
@@ -1421,14 +1420,14 @@ Public Class clsLogic
     ''' Counts every digit in the string, wherever it is: "Tel. 0123 45" gives 6.
     ''' </summary>
     Public Shared Function Nums(ByVal str As String) As Integer
+        Dim intCurr As Integer
         Dim intCount As Integer
-        Dim intUpTo As Integer
 
-        For intCount = 0 To str.Length - 1
-            If Char.IsDigit(str.Chars(intCount)) Then intUpTo += 1
+        For intCurr = 0 To str.Length - 1
+            If Char.IsDigit(str.Chars(intCurr)) Then intCount += 1
         Next
 
-        Return intUpTo
+        Return intCount
     End Function
 
     ''' <summary>
@@ -1440,13 +1439,13 @@ Public Class clsLogic
         'if only zur Kontrolle (def-dateien)
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-        Dim intRow As Integer
-        Dim intCharNums As String = "0123456789()/-+[]"
+        Dim intCurr As Integer
+        Dim strAllowedInPhone As String = "0123456789()/-+[]"
         Dim strTmp As String = ""
 
-        For intRow = 0 To strNr.Length - 1
-            If intCharNums.IndexOf(strNr.Chars(intRow)) >= 0 Then
-                strTmp &= strNr.Chars(intRow)
+        For intCurr = 0 To strNr.Length - 1
+            If strAllowedInPhone.IndexOf(strNr.Chars(intCurr)) >= 0 Then
+                strTmp &= strNr.Chars(intCurr)
             End If
         Next
 
