@@ -51,14 +51,14 @@ Public Class Config
 #Region "private functions"
 
     Private Function INIRead(ByVal Section As String, ByVal Title As String, ByVal Standard As String) As String
-        Dim nl As Integer
-        Dim lfg As String
+        Dim Length As Integer
+        Dim Buffer As String
 
         ' GetPrivateProfileString returns the number of characters copied, so Substring keeps just
         ' the value; longer values are cut to fit the 1024-character buffer.
-        lfg = Microsoft.VisualBasic.Space(1024)
-        nl = GetPrivateProfileString(Section, Title, Standard, lfg, 1024, INIFile)
-        INIRead = lfg.Substring(0, nl)
+        Buffer = Microsoft.VisualBasic.Space(1024)
+        Length = GetPrivateProfileString(Section, Title, Standard, Buffer, 1024, INIFile)
+        INIRead = Buffer.Substring(0, Length)
     End Function
 
     Private Sub INIWrite(ByVal Section As String, ByVal Title As String, ByVal Value As String)
@@ -75,12 +75,12 @@ Public Class Config
     Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
     Public Function IniReadString(ByVal Sektion As String, ByVal Titel As String, ByVal Vorgabe As String, ByVal Laenge As Short, ByVal Datei As String) As String
-        Dim lg2 As String
-        Dim nl2 As Integer
+        Dim Buffer As String
+        Dim Length As Integer
         ' The buffer is one character longer than the size passed as nSize.
-        lg2 = Microsoft.VisualBasic.Space(Laenge + 1)
-        nl2 = GetPrivateProfileString(Sektion, Titel, Vorgabe, lg2, Laenge, Datei)
-        IniReadString = lg2.Substring(0, nl2)
+        Buffer = Microsoft.VisualBasic.Space(Laenge + 1)
+        Length = GetPrivateProfileString(Sektion, Titel, Vorgabe, Buffer, Laenge, Datei)
+        IniReadString = Buffer.Substring(0, Length)
     End Function
 
     Public Function IniWriteString(ByVal Sektion As String, ByVal Titel As String, ByVal Inhalt As String, ByVal Datei As String) As Integer

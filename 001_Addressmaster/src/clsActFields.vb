@@ -10,10 +10,10 @@ Public Class clsActField
     Public FieldName As String
     Public strType As String
 
-    Public Sub New(ByVal strDisplayName As String, ByVal strFieldName As String, ByVal strT As String)
+    Public Sub New(ByVal strDisplayName As String, ByVal strFieldName As String, ByVal strType As String)
         Me.DisplayName = strDisplayName
         Me.FieldName = strFieldName
-        Me.strType = strT
+        Me.strType = strType
     End Sub
 
 End Class

@@ -167,7 +167,6 @@ Public Class clsDefinitions
         Dim strText As String
         Dim strFieldName As String
         Dim DR As DataRow
-        Dim objDefinition As clsDefinition
         Dim bIgnoreCase As Boolean
 
         Dim bOK As Boolean = True

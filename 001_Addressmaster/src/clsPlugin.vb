@@ -34,9 +34,9 @@ Public Class clsPlugin
 
         ' The dialog opens even when the key was just invalidated; AM carries the licence flags
         ' set above.
-        Dim X As New formMain With {.ACTAPP = AM.App, .AM = AM}
-        X.SetLanguage()
-        X.ShowDialog(Form.ActiveForm)
+        Dim MainForm As New formMain With {.ACTAPP = AM.App, .AM = AM}
+        MainForm.SetLanguage()
+        MainForm.ShowDialog(Form.ActiveForm)
     End Sub
 
     Private Sub _App_BeforeLogoff(sender As Object, e As EventArgs) Handles _App.BeforeLogoff
