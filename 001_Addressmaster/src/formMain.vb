@@ -291,7 +291,7 @@ Public Class formMain
         If Not ColorActualRow.Equals(Color.Empty) Then
           Dim formatStyle As Janus.Windows.GridEX.GridEXFormatStyle = New Janus.Windows.GridEX.GridEXFormatStyle
           formatStyle.BackColor = Color.Beige
-          formatStyle.ForeColor = CType(ActRow(2), Color)
+          formatStyle.ForeColor = ColorActualRow
           GridMain.GetRow(ii).RowStyle = formatStyle
         End If
       End If
@@ -371,7 +371,7 @@ Public Class formMain
     For I = 0 To clsLogic.ActFields.Count - 1
       ' A field that fails is skipped so the remaining entries still reach both lists.
       Try
-        ActField = CType(clsLogic.ActFields(I), clsActField)
+        ActField = clsLogic.ActFields(I)
         myValueListItem = New Janus.Windows.GridEX.GridEXValueListItem
         myValueListItem.Text = ActField.DisplayName
         myValueListItem.Value = ActField.DisplayName
@@ -551,7 +551,7 @@ Public Class formMain
         ' Rows whose field name is not in ActFields write nothing.
         jj = clsLogic.ActFields.IndexByFieldName(CurrentClipRow.ActFieldName)
         If jj >= 0 Then
-          CurrentActField = CType(clsLogic.ActFields(jj), clsActField)
+          CurrentActField = clsLogic.ActFields(jj)
 
           Select Case CurrentActField.strType
             Case AppStr.Act.Typ.Character, AppStr.Act.Typ.Url, AppStr.Act.Typ.Email
@@ -654,8 +654,7 @@ Public Class formMain
 
               ' The formatted number keeps its separators; the raw number keeps digits only. For
               ' example, "(030) 123-45" gives "03012345".
-              Dim rn As String = GetRawNumber(number)
-              myNumber = New Act.Framework.Phones.PhoneNumber(number, rn, Nothing, CountryCode)
+              myNumber = New Act.Framework.Phones.PhoneNumber(number, GetRawNumber(number), Nothing, CountryCode)
               myFieldDesc.SetValue(MyContact, myNumber)
             Case AppStr.Act.Typ.Upper
               MyContact.Fields.Item(CurrentActField.FieldName, True) = CurrentClipRow.Text.ToUpper
@@ -705,7 +704,7 @@ Public Class formMain
         ' check if duplicate does remain duplicate after update
         Dim dups As Contacts.ContactList = ACTAPP.ActFramework.Contacts.GetDuplicateContacts(MyContact, True)
         'updates to contacts without duplicates and duplicate changes may not trigger a warning
-        If dups.Count > 1 Or (dups.Count = 1 And Not (DirectCast(dups.Item(0), Contacts.Contact).ID.Equals(DirectCast(MyContact, Contacts.Contact).ID))) Then
+        If dups.Count > 1 Or (dups.Count = 1 And Not (DirectCast(dups.Item(0), Contacts.Contact).ID.Equals(MyContact.ID))) Then
           ' The double negation means the changes are dropped only when the answer is No. The
           ' existing contact is cancelled but never deleted.
           If Not (MsgBox(IIf(AM.GetGUILanguage = enumActVersion.German, "Achtung! Der Satz wird zu einem Duplikat. Wirklich bearbeiten?", "Attention! This record will be a duplicate. Still update?"), MsgBoxStyle.YesNo, Text) <> MsgBoxResult.No) Then
